@@ -627,9 +627,9 @@ Public Class RptMT2172_Out
         decURKEI = CDec(txtCHIKU_KINGAKU_KINGAKU.Text)
         decSORI = CDec(txtCHIKU_ARARI_ARAKIN.Text)
 
-        ' A district whose quantity, sales and gross profit all total zero is hidden, and its
-        ' ratios are not computed.
-        If decKOSU = 0 And decURKEI = 0 And decSORI = 0 Then
+        ' With no subtotal chosen (C_顧客) no district footer prints. Otherwise a district whose
+        ' quantity, sales and gross profit all total zero is hidden, and its ratios are not computed.
+        If gintRbnFlag1 = C_顧客 Or (decKOSU = 0 And decURKEI = 0 And decSORI = 0) Then
             GrpFCHIKU.Visible = False
         Else
             Subグループ_DataSet()
@@ -844,10 +844,11 @@ Public Class RptMT2172_Out
         Dim argCHIKU(2) As Object
 
 
-        ' The store comes from the header label through mintTenpo_T. The district comes from
-        ' mRow_Main, which is whatever row FetchData read last.
+        ' The store comes from the header label through mintTenpo_T. The district comes from the
+        ' Detail's key box, which still holds the ended district's last row: mRow_Main already
+        ' holds the next district's first row when this footer is formatted.
         argCHIKU(0) = CInt(mintTenpo_T)
-        argCHIKU(1) = mRow_Main.Item("CHIKU")
+        argCHIKU(1) = CInt(txtCHIKU_KEY.Text)
         ' The key is store, district and the value 9999999999999999. The row it finds supplies the
         ' district's customer count, the denominator for quantity per customer and sales per
         ' customer below.
@@ -879,7 +880,7 @@ Public Class RptMT2172_Out
         End If
 
         argCHIKU(0) = CInt(mintTenpo_T)
-        argCHIKU(1) = mRow_Main.Item("CHIKU")
+        argCHIKU(1) = CInt(txtCHIKU_KEY.Text)
         argCHIKU(2) = 9999999999999999
         p_row = gdtbKyaku.Rows.Find(argCHIKU)
         If p_row Is Nothing Then
@@ -906,7 +907,7 @@ Public Class RptMT2172_Out
         End If
 
         argCHIKU(0) = CInt(mintTenpo_T)
-        argCHIKU(1) = mRow_Main.Item("CHIKU")
+        argCHIKU(1) = CInt(txtCHIKU_KEY.Text)
         argCHIKU(2) = 9999999999999999
         p_row = gdtbKyaku.Rows.Find(argCHIKU)
         If p_row Is Nothing Then
