@@ -50,9 +50,10 @@ Public Class frm顧客範囲
             lbl.SetBounds(10, 26 * i - 13, 100, 20)
             txtFrom(i - 1).SetBounds(120, 26 * i - 16, 100, 20)
             txtTo(i - 1).SetBounds(230, 26 * i - 16, 100, 20)
-            txtFrom(i - 1).Visible = gudt項目Data(i).mintFlag = 1 Or gudt項目Data(i).mintFlag = 2
-            txtTo(i - 1).Visible = txtFrom(i - 1).Visible And gudt項目Data(i).mintToTxtFlag = 1
-            lbl.Visible = txtFrom(i - 1).Visible
+            Dim blnShow As Boolean = gudt項目Data(i).mintFlag = 1 Or gudt項目Data(i).mintFlag = 2
+            lbl.Visible = blnShow
+            txtFrom(i - 1).Visible = blnShow
+            txtTo(i - 1).Visible = blnShow And gudt項目Data(i).mintToTxtFlag = 1
             Me.Controls.AddRange(New Control() {lbl, txtFrom(i - 1), txtTo(i - 1)})
         Next
 
