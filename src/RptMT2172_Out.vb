@@ -656,15 +656,15 @@ Public Class RptMT2172_Out
             Dim cls As clsEIGYO.mclsEIGYO
             Me.lblTENKI.Visible = True
             Me.lblTENKI.Text = ""
-            ' A blank store code leaves the weather label visible but empty.
-            If lblH_TENPO_CD.Text.Trim = Nothing Then
+            ' A blank store code, or a From date that is no number once its slashes are removed,
+            ' leaves the weather label visible but empty.
+            If lblH_TENPO_CD.Text.Trim = Nothing Or Not IsNumeric(Replace(gFrm顧客範囲.txt日付From.Text, "/", "")) Then
                 Exit Sub
             End If
             cls = gobjEigyo
             cls.mintKAISYA = gintIni会社
             cls.mintTENPO = CInt(Me.lblH_TENPO_CD.Text)
-            ' The From date text has its slashes removed and is read as one integer. CInt throws
-            ' if what remains is not a number.
+            ' The From date text has its slashes removed and is read as one integer.
             cls.mintYMD = CInt(Replace(gFrm顧客範囲.txt日付From.Text, "/", ""))
             If cls.Fnc日付_３天気名称 = True Then
                 Me.lblTENKI.Text = "天候 : " & cls.mstrTENKINM1

@@ -226,6 +226,7 @@ Public Class ReportTests
     Public Sub Weather_PrintsOnDailyReportsOnly()
         Has(Lines(Print(), "GrpHTENPO")(0), "lblTENKI=天候 : 晴れ")
         HasNo(Lines(Print(Sub() gFrm顧客範囲.txt日付From.Text = "2026/12/02"), "GrpHTENPO")(0), "lblTENKI")
+        HasNo(Lines(Print(Sub() gFrm顧客範囲.txt日付From.Text = "2026-12-01"), "GrpHTENPO")(0), "lblTENKI")
         HasNo(Lines(Print(Sub() Choose(2, 3)), "GrpHTENPO")(0), "lblTENKI")
     End Sub
 
