@@ -506,7 +506,7 @@ Public Class RptMT2172_Out
     ''' Each call reads the next gdtbMain row into the report fields. mintI is the index of the row
     ''' to read next.
     ''' </summary>
-    Private Sub RptMT2172_Out2_FetchData(ByVal sender As Object, ByVal eArgs As FetchEventArgs) Handles MyBase.FetchData
+    Private Sub RptMT2172_Out_FetchData(ByVal sender As Object, ByVal eArgs As FetchEventArgs) Handles MyBase.FetchData
 
         Dim c As Integer = gdtbMain.Columns.Count
         Dim argTENPO_CD(0) As Object
@@ -650,7 +650,7 @@ Public Class RptMT2172_Out
         Sub店舗_DataSet()
         i = 1
     End Sub
-    Private Sub GrpHtenpo_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpHTENPO.Format
+    Private Sub GrpHTENPO_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpHTENPO.Format
         ' Weather is shown only when gintRbnFlag2 is 1, the choice that titles the report 日次.
         If gintRbnFlag2 = 1 Then
             Dim cls As clsEIGYO.mclsEIGYO
@@ -1229,7 +1229,7 @@ Public Class RptMT2172_Out
                             ReDim Preserve udtFromToData(j)
                             udtFromToData(j).intI = i
                             udtFromToData(j).strFrom = gFrm顧客範囲.txtランクFrom.Text
-                            udtFromToData(j).strTo = gFrm顧客範囲.txtランクto.Text
+                            udtFromToData(j).strTo = gFrm顧客範囲.txtランクTo.Text
                         End If
                     Case 13      '郵便番号
                         If .gudt項目Data(i).mintFlag = 1 Or .gudt項目Data(i).mintFlag = 2 Then
