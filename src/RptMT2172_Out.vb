@@ -16,7 +16,7 @@ Public Class RptMT2172_Out
     ''' This is captured once, when the report object is created. FetchData stops at this count, so
     ''' rows added to gdtbMain afterwards are never printed.
     ''' </summary>
-    Dim mintDitailMax As Integer = gdtbMain.Rows.Count
+    Dim mintDetailMax As Integer = gdtbMain.Rows.Count
     Dim mintMaxPage As Integer
     Dim mintPage As Integer
     Dim mbln1LinePrint As Boolean
@@ -499,7 +499,7 @@ Public Class RptMT2172_Out
         End With
         ' The progress bar maximum is the number of detail rows. FetchData advances element 1 as
         ' rows are read.
-        gcntFP.mcntFPintPbar(0) = mintDitailMax
+        gcntFP.mcntFPintPbar(0) = mintDetailMax
 
     End Sub
     ''' <summary>
@@ -513,7 +513,7 @@ Public Class RptMT2172_Out
         Dim argTENPO_CHIKU(1) As Object
         Dim jj As Integer = 0
         ' With no rows, the first fetch ends the report.
-        If mintI > mintDitailMax - 1 Then
+        If mintI > mintDetailMax - 1 Then
             eArgs.EOF = True
         Else
             mRow_Main = gdtbMain.Rows(mintI)    '次の行を読み込む
