@@ -9,7 +9,7 @@ Public Class RptMT2172_Out
     Inherits DataDynamics.ActiveReports.ActiveReport
 
     Dim mintI As Integer = 0
-    Dim i As Integer = 1
+    Dim mintStripe As Integer = 1
     Dim mintGyo As Integer
     Dim mintDataMax As Integer
     ''' <summary>
@@ -603,12 +603,12 @@ Public Class RptMT2172_Out
             Detail.AddBookmark("(店舗：" & txtTENPO_KEY.Text & ")" & lblH_TENPO_NM.Text & "\(顧客：" & txtKMF_CD.Text & ")" & txtKMF_NM.Text)
             ' Odd counts print white and even counts print WhiteSmoke. The counter starts at 1, so
             ' each block of rows begins with white.
-            If i Mod 2 = 0 Then
+            If mintStripe Mod 2 = 0 Then
                 Me.Detail.BackColor = System.Drawing.Color.WhiteSmoke
             Else
                 Me.Detail.BackColor = System.Drawing.Color.White
             End If
-            i = i + 1
+            mintStripe = mintStripe + 1
         End If
     End Sub
 
@@ -637,7 +637,7 @@ Public Class RptMT2172_Out
         End If
         ' This restarts the stripe counter, so the first detail row after each subtotal prints
         ' white.
-        i = 1
+        mintStripe = 1
     End Sub
     Private Sub GrpFTENPO_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpFTENPO.Format
         ' This is the same store-key rule as the district footer, so both footers look up the same
@@ -648,7 +648,7 @@ Public Class RptMT2172_Out
             mintTenpo_T = CInt(lblH_TENPO_CD.Text)
         End If
         Sub店舗_DataSet()
-        i = 1
+        mintStripe = 1
     End Sub
     Private Sub GrpHTENPO_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpHTENPO.Format
         ' Weather is shown only when gintRbnFlag2 is 1, the choice that titles the report 日次.
@@ -1082,8 +1082,7 @@ Public Class RptMT2172_Out
     '*　ヘッダー項目設定　処理
     '******************************************************************************
     Private Sub subヘッダー項目設定処理()
-        ' This local i shadows the stripe counter field, so setting the headings leaves row
-        ' shading untouched. All 26 headings come from entry 1 of gudt帳票ヘッダー項目Data.
+        ' All 26 headings come from entry 1 of gudt帳票ヘッダー項目Data.
         Dim i As Integer = 1
         Me.lblH1.Text = gudt帳票ヘッダー項目Data(i).mstrHeaderNm1
         Me.lblH2.Text = gudt帳票ヘッダー項目Data(i).mstrHeaderNm2
@@ -1117,7 +1116,6 @@ Public Class RptMT2172_Out
     '*　検索条件印字設定　処理
     '******************************************************************
     Private Sub sub検索条件設定処理()
-        ' This local i also shadows the stripe counter field.
         Dim i As Integer
         Dim j As Integer = 0
         ' Slot 0 is never used. Kept criteria start at index 1, so j is also their count.
