@@ -1255,21 +1255,21 @@ Public Class RptMT2172_Out
         For i = 1 To j
             With gFrm顧客範囲
                 '***日付-Toコントロールがマルチインデックスになっていて、かつ日付-To項目の検索項目フラグが'0'の場合、特殊処理！！
-                Dim intTXT日付 As Integer = udtFromToData(i).intI
+                Dim int項目No As Integer = udtFromToData(i).intI
                 ' For the date criterion, mintToTxtFlag is rewritten from the To box's visibility
                 ' on gFrm顧客範囲. The range mark and To value then appear only when a To date was
                 ' shown. This changes the form's data as well as the report.
                 If udtFromToData(i).intI = 3 Then       '日付所得
                     If gFrm顧客範囲.txt日付To.Visible Then
-                        .gudt項目Data(intTXT日付).mintToTxtFlag = 1
+                        .gudt項目Data(int項目No).mintToTxtFlag = 1
                     Else
-                        .gudt項目Data(intTXT日付).mintToTxtFlag = 0
+                        .gudt項目Data(int項目No).mintToTxtFlag = 0
                     End If
                 End If
 
                 Select Case i
                     Case 1
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl1Kara.Visible = True
                             Me.lbl1To.Visible = True
                             lbl1To.Text = udtFromToData(1).strTo
@@ -1277,97 +1277,97 @@ Public Class RptMT2172_Out
                         Me.lbl1.Visible = True
                         Me.lbl1From.Visible = True
                         ' The "*" is stripped from the criterion name before printing.
-                        lbl1.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl1.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl1From.Text = udtFromToData(1).strFrom
                     Case 2
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl2Kara.Visible = True
                             Me.lbl2To.Visible = True
                             lbl2To.Text = udtFromToData(2).strTo
                         End If
                         Me.lbl2.Visible = True
                         Me.lbl2From.Visible = True
-                        lbl2.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl2.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl2From.Text = udtFromToData(2).strFrom
                     Case 3
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl3Kara.Visible = True
                             Me.lbl3To.Visible = True
                             lbl3To.Text = udtFromToData(3).strTo
                         End If
                         Me.lbl3.Visible = True
                         Me.lbl3From.Visible = True
-                        lbl3.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl3.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl3From.Text = udtFromToData(3).strFrom
                     Case 4
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl4Kara.Visible = True
                             Me.lbl4To.Visible = True
                             lbl4To.Text = udtFromToData(4).strTo
                         End If
                         Me.lbl4.Visible = True
                         Me.lbl4From.Visible = True
-                        lbl4.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl4.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl4From.Text = udtFromToData(4).strFrom
                     Case 5
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl5Kara.Visible = True
                             Me.lbl5To.Visible = True
                             lbl5To.Text = udtFromToData(5).strTo
                         End If
                         Me.lbl5.Visible = True
                         Me.lbl5From.Visible = True
-                        lbl5.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl5.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl5From.Text = udtFromToData(5).strFrom
                     Case 6
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl6Kara.Visible = True
                             Me.lbl6To.Visible = True
                             lbl6To.Text = udtFromToData(6).strTo
                         End If
                         Me.lbl6.Visible = True
                         Me.lbl6From.Visible = True
-                        lbl6.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl6.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl6From.Text = udtFromToData(6).strFrom
                     Case 7
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl7Kara.Visible = True
                             Me.lbl7To.Visible = True
                             lbl7To.Text = udtFromToData(7).strTo
                         End If
                         Me.lbl7.Visible = True
                         Me.lbl7From.Visible = True
-                        lbl7.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl7.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl7From.Text = udtFromToData(7).strFrom
                     Case 8
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl8Kara.Visible = True
                             Me.lbl8To.Visible = True
                             lbl8To.Text = udtFromToData(8).strTo
                         End If
                         Me.lbl8.Visible = True
                         Me.lbl8From.Visible = True
-                        lbl8.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl8.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl8From.Text = udtFromToData(8).strFrom
                     Case 9
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl9Kara.Visible = True
                             Me.lbl9To.Visible = True
                             lbl9To.Text = udtFromToData(9).strTo
                         End If
                         Me.lbl9.Visible = True
                         Me.lbl9From.Visible = True
-                        lbl9.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl9.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl9From.Text = udtFromToData(9).strFrom
                     Case 10
-                        If .gudt項目Data(intTXT日付).mintToTxtFlag = 1 Then
+                        If .gudt項目Data(int項目No).mintToTxtFlag = 1 Then
                             Me.lbl10Kara.Visible = True
                             Me.lbl10To.Visible = True
                             lbl10To.Text = udtFromToData(10).strTo
                         End If
                         Me.lbl10.Visible = True
                         Me.lbl10From.Visible = True
-                        lbl10.Text = Replace(.gudt項目Data(intTXT日付).mstrName, "*", "")
+                        lbl10.Text = Replace(.gudt項目Data(int項目No).mstrName, "*", "")
                         lbl10From.Text = udtFromToData(10).strFrom
                 End Select
             End With
