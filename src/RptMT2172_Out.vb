@@ -978,7 +978,7 @@ Public Class RptMT2172_Out
     Private Sub Sub店舗_DataSet()
         Dim m As Decimal
         Dim p_row As DataRow
-        Dim argCHIKU(0) As Object
+        Dim argTENPO_CD(0) As Object
         Dim argTenpo(2) As Object
 
         ' This is the store's customer-count row, with 99999999 and 9999999999999999 in the last
@@ -1061,9 +1061,9 @@ Public Class RptMT2172_Out
             txtTENPO_ARARI_ARA.Text = Format(CDec(txtTENPO_ARARI_ARAKIN.Text) / CDec(txtTENPO_KINGAKU_KINGAKU.Text) * 100, "###0.00") & "%"
         End If
 
-        argCHIKU(0) = CInt(mintTenpo_T)
+        argTENPO_CD(0) = CInt(mintTenpo_T)
         ' A one-part key, the store alone, as gdtbTenpoTotal is searched elsewhere.
-        p_row = gdtbTenpoTotal.Rows.Find(argCHIKU)
+        p_row = gdtbTenpoTotal.Rows.Find(argTENPO_CD)
         If p_row Is Nothing Then
             txtTENPO_ARARI_KOUSEI.Text = ""
         ElseIf CDec(txtTENPO_ARARI_ARAKIN.Text) = 0 Or CDec(p_row("D_SORI")) = 0 Then
