@@ -399,7 +399,7 @@ Public Class RptMT2172_Out
         ' When gintIniTotalPage is 1, the page number and its label are hidden and the total-page
         ' box counts over all pages. Label6 is moved to a left position of 9.66.
         If gintIniTotalPage = 1 Then
-            Me.Label6.Left = CType(9.66, Single)
+            Me.Label6.Left = 9.66F
             Me.txtTotalPage.SummaryRunning = DataDynamics.ActiveReports.SummaryRunning.All
             Me.txtPage.Visible = False
             Me.Label5.Visible = False
@@ -559,7 +559,7 @@ Public Class RptMT2172_Out
                     ' Postal codes print as the first three characters, a hyphen, then the next
                     ' four. A CHIKU of 1234567 prints as 123-4567. Text shorter than seven
                     ' characters gives a shorter part after the hyphen.
-                    Fields.Item("CHIKU_CD").Value = CStr(Mid(mRow_Main.Item("CHIKU").ToString, 1, 3) + "-" + Mid(mRow_Main.Item("CHIKU").ToString, 4, 4))
+                    Fields.Item("CHIKU_CD").Value = Mid(mRow_Main.Item("CHIKU").ToString, 1, 3) & "-" & Mid(mRow_Main.Item("CHIKU").ToString, 4, 4)
 
                     Dim blnFND As Boolean
                     Dim mcls As clsZIPMF.mclsZIPMF
@@ -847,7 +847,7 @@ Public Class RptMT2172_Out
         ' The store comes from the header label through mintTenpo_T. The district comes from the
         ' Detail's key box, which still holds the ended district's last row: mRow_Main already
         ' holds the next district's first row when this footer is formatted.
-        argCHIKU(0) = CInt(mintTenpo_T)
+        argCHIKU(0) = mintTenpo_T
         argCHIKU(1) = CInt(txtCHIKU_KEY.Text)
         ' The key is store, district and the value 9999999999999999. The row it finds supplies the
         ' district's customer count, the denominator for quantity per customer and sales per
@@ -863,7 +863,7 @@ Public Class RptMT2172_Out
             txtCHIKU_KOSU_K_POINT.Text = Format(CDec(txtCHIKU_KOSU_KOSU.Text) / CDec(p_row("D_KYAKU")), "#,##0.0")
         End If
 
-        argTENPO_CD(0) = CInt(mintTenpo_T)
+        argTENPO_CD(0) = mintTenpo_T
         p_row = gdtbTenpoTotal.Rows.Find(argTENPO_CD)
         If p_row Is Nothing Then
             txtCHIKU_KOSU_KOUSEI.Text = ""
@@ -879,7 +879,7 @@ Public Class RptMT2172_Out
             txtCHIKU_KOSU_ZENNEN.Text = Format(CDec(txtCHIKU_KOSU_KOSU.Text) / CDec(txtCHIKU_Z_KOSU_KOSU.Text) * 100, "###0.00") & "%"
         End If
 
-        argCHIKU(0) = CInt(mintTenpo_T)
+        argCHIKU(0) = mintTenpo_T
         argCHIKU(1) = CInt(txtCHIKU_KEY.Text)
         argCHIKU(2) = 9999999999999999
         p_row = gdtbKyaku.Rows.Find(argCHIKU)
@@ -892,7 +892,7 @@ Public Class RptMT2172_Out
         End If
 
 
-        argCHIKU(0) = CInt(mintTenpo_T)
+        argCHIKU(0) = mintTenpo_T
         ' The key here is the same one the store footer uses for its customer count, so the
         ' district's customer share is taken against the whole store.
         argCHIKU(1) = 99999999
@@ -906,7 +906,7 @@ Public Class RptMT2172_Out
             txtCHIKU_KYAKU_KOUSEI.Text = Format(m / CDec(p_row("D_KYAKU")) * 100, "###0.00") & "%"
         End If
 
-        argCHIKU(0) = CInt(mintTenpo_T)
+        argCHIKU(0) = mintTenpo_T
         argCHIKU(1) = CInt(txtCHIKU_KEY.Text)
         argCHIKU(2) = 9999999999999999
         p_row = gdtbKyaku.Rows.Find(argCHIKU)
@@ -934,7 +934,7 @@ Public Class RptMT2172_Out
             txtCHIKU_KINGAKU_P_TANKA.Text = Format(Fix(CDec(txtCHIKU_KINGAKU_KINGAKU.Text) / CDec(txtCHIKU_KOSU_KOSU.Text)), "####,###,##0")
         End If
 
-        argTENPO_CD(0) = CInt(mintTenpo_T)
+        argTENPO_CD(0) = mintTenpo_T
         p_row = gdtbTenpoTotal.Rows.Find(argTENPO_CD)
         If p_row Is Nothing Then
             txtCHIKU_KINGAKU_KOUSEI.Text = ""
@@ -955,7 +955,7 @@ Public Class RptMT2172_Out
             txtCHIKU_ARARI_ARA.Text = Format(CDec(txtCHIKU_ARARI_ARAKIN.Text) / CDec(txtCHIKU_KINGAKU_KINGAKU.Text) * 100, "###0.00") & "%"
         End If
 
-        argTENPO_CD(0) = CInt(mintTenpo_T)
+        argTENPO_CD(0) = mintTenpo_T
         p_row = gdtbTenpoTotal.Rows.Find(argTENPO_CD)
         If p_row Is Nothing Then
             txtCHIKU_ARARI_KOUSEI.Text = ""
@@ -984,7 +984,7 @@ Public Class RptMT2172_Out
         ' This is the store's customer-count row, with 99999999 and 9999999999999999 in the last
         ' two key positions. It supplies the denominator for quantity per customer and sales per
         ' customer.
-        argTenpo(0) = CInt(mintTenpo_T)
+        argTenpo(0) = mintTenpo_T
         argTenpo(1) = 99999999
         argTenpo(2) = 9999999999999999
         p_row = gdtbKyaku.Rows.Find(argTenpo)
@@ -1007,7 +1007,7 @@ Public Class RptMT2172_Out
         End If
 
 
-        argTenpo(0) = CInt(mintTenpo_T)
+        argTenpo(0) = mintTenpo_T
         argTenpo(1) = 99999999
         argTenpo(2) = 9999999999999999
         p_row = gdtbKyaku.Rows.Find(argTenpo)
@@ -1021,7 +1021,7 @@ Public Class RptMT2172_Out
 
         txtTENPO_KYAKU_KOUSEI.Text = ""
 
-        argTenpo(0) = CInt(mintTenpo_T)
+        argTenpo(0) = mintTenpo_T
         argTenpo(1) = 99999999
         argTenpo(2) = 9999999999999999
         p_row = gdtbKyaku.Rows.Find(argTenpo)
@@ -1061,7 +1061,7 @@ Public Class RptMT2172_Out
             txtTENPO_ARARI_ARA.Text = Format(CDec(txtTENPO_ARARI_ARAKIN.Text) / CDec(txtTENPO_KINGAKU_KINGAKU.Text) * 100, "###0.00") & "%"
         End If
 
-        argTENPO_CD(0) = CInt(mintTenpo_T)
+        argTENPO_CD(0) = mintTenpo_T
         ' A one-part key, the store alone, as gdtbTenpoTotal is searched elsewhere.
         p_row = gdtbTenpoTotal.Rows.Find(argTENPO_CD)
         If p_row Is Nothing Then
