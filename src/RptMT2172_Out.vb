@@ -508,10 +508,6 @@ Public Class RptMT2172_Out
     ''' </summary>
     Private Sub RptMT2172_Out_FetchData(ByVal sender As Object, ByVal eArgs As FetchEventArgs) Handles MyBase.FetchData
 
-        Dim c As Integer = gdtbMain.Columns.Count
-        Dim argTENPO_CD(0) As Object
-        Dim argTENPO_CHIKU(1) As Object
-        Dim jj As Integer = 0
         ' With no rows, the first fetch ends the report.
         If mintI > mintDetailMax - 1 Then
             eArgs.EOF = True
@@ -561,18 +557,14 @@ Public Class RptMT2172_Out
                     ' characters gives a shorter part after the hyphen.
                     Fields.Item("CHIKU_CD").Value = Mid(mRow_Main.Item("CHIKU").ToString, 1, 3) & "-" & Mid(mRow_Main.Item("CHIKU").ToString, 4, 4)
 
-                    Dim blnFND As Boolean
-                    Dim mcls As clsZIPMF.mclsZIPMF
                     ' A fresh one-element array is put on gobjZipmf before each lookup. The code
                     ' is set in element 0 before fnc郵便番号_get runs, and the name is read back from
                     ' the same element.
                     gobjZipmf.mudtZIPMF = New clsZIPMF.mclsZIPMF.Data(0) {}
-                    mcls = gobjZipmf
-                    With mcls
+                    With gobjZipmf
                         .mudtZIPMF(0).mintCD = CInt(mRow_Main.Item("CHIKU"))
-                        blnFND = gobjZipmf.fnc郵便番号_get()
                         '- 存在するデータか確認する
-                        If blnFND Then
+                        If .fnc郵便番号_get() Then
                             ' The two name parts are joined and trailing spaces trimmed.
                             Fields.Item("CHIKU_NM").Value = RTrim(.mudtZIPMF(0).mstrNM1 & .mudtZIPMF(0).mstrNM2)
                         End If
@@ -653,7 +645,6 @@ Public Class RptMT2172_Out
     Private Sub GrpHTENPO_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpHTENPO.Format
         ' Weather is shown only when gintRbnFlag2 is 1, the choice that titles the report 日次.
         If gintRbnFlag2 = 1 Then
-            Dim cls As clsEIGYO.mclsEIGYO
             Me.lblTENKI.Visible = True
             Me.lblTENKI.Text = ""
             ' A blank store code, or a From date that is no number once its slashes are removed,
@@ -661,15 +652,13 @@ Public Class RptMT2172_Out
             If lblH_TENPO_CD.Text.Trim = Nothing Or Not IsNumeric(Replace(gFrm顧客範囲.txt日付From.Text, "/", "")) Then
                 Exit Sub
             End If
-            cls = gobjEigyo
-            cls.mintKAISYA = gintIni会社
-            cls.mintTENPO = CInt(Me.lblH_TENPO_CD.Text)
+            gobjEigyo.mintKAISYA = gintIni会社
+            gobjEigyo.mintTENPO = CInt(Me.lblH_TENPO_CD.Text)
             ' The From date text has its slashes removed and is read as one integer.
-            cls.mintYMD = CInt(Replace(gFrm顧客範囲.txt日付From.Text, "/", ""))
-            If cls.Fnc日付_３天気名称 = True Then
-                Me.lblTENKI.Text = "天候 : " & cls.mstrTENKINM1
+            gobjEigyo.mintYMD = CInt(Replace(gFrm顧客範囲.txt日付From.Text, "/", ""))
+            If gobjEigyo.Fnc日付_３天気名称 = True Then
+                Me.lblTENKI.Text = "天候 : " & gobjEigyo.mstrTENKINM1
             End If
-            cls = Nothing
         End If
     End Sub
 
