@@ -414,15 +414,15 @@ Public Class RptMT2172_Out
         ' footer. Values 2 to 4 show the footer titled by district, postal code or rank, matching
         ' C_地区, C_郵便番号 and C_ﾗﾝｸ. Any other value leaves the footer as the layout has it.
         Select Case gintRbnFlag1
-            Case 1
+            Case C_顧客
                 GrpFCHIKU.Visible = False
-            Case 2
+            Case C_地区
                 GrpFCHIKU.Visible = True
                 txtGroup.Text = "地区 計"
-            Case 3
+            Case C_郵便番号
                 GrpFCHIKU.Visible = True
                 txtGroup.Text = "郵便番号 計"
-            Case 4
+            Case C_ﾗﾝｸ
                 GrpFCHIKU.Visible = True
                 txtGroup.Text = "ランク 計"
 
@@ -548,10 +548,10 @@ Public Class RptMT2172_Out
             ' carries over. When the postal lookup fails, it stays empty.
             Fields.Item("CHIKU_NM").Value = ""
             Select Case gintRbnFlag1
-                Case 1
-                Case 2
+                Case C_顧客
+                Case C_地区
                     Fields.Item("CHIKU_CD").Value = Format(mRow_Main.Item("CHIKU"), "####0")
-                Case 3
+                Case C_郵便番号
                     ' Postal codes print as the first three characters, a hyphen, then the next
                     ' four. A CHIKU of 1234567 prints as 123-4567. Text shorter than seven
                     ' characters gives a shorter part after the hyphen.
@@ -569,7 +569,7 @@ Public Class RptMT2172_Out
                             Fields.Item("CHIKU_NM").Value = RTrim(.mudtZIPMF(0).mstrNM1 & .mudtZIPMF(0).mstrNM2)
                         End If
                     End With
-                Case 4
+                Case C_ﾗﾝｸ
                     Fields.Item("CHIKU_CD").Value = Format(mRow_Main.Item("CHIKU"), "#0")
             End Select
 
