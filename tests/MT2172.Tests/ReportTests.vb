@@ -6,8 +6,8 @@
 ''' its boxes and options, presses 印刷 and reads the report printed on standard output.
 ''' </summary>
 Public Class ReportTests
-    Private Const C As Integer = 99999999
-    Private Const K As Long = 9999999999999999
+    Private Const AllDistricts As Integer = 99999999
+    Private Const AllCustomers As Long = 9999999999999999
     Private ReadOnly mds As New DataSet
 
     ' Store 1 (本店): district 1234567 with customers 1, 2 (all zero) and 3, district 2345678
@@ -36,10 +36,10 @@ Public Class ReportTests
         Main(1, 1234567, 3, 3, 2000, 500, 3, 2000, 500)
         Main(1, 2345678, 4, 22, 2000, 250, 22, 2000, 250)
         Main(1, 3456789, 5, 0, 0, 0, 1, 1, 1)
-        mds.Tables("KYAKU").Rows.Add(1, C, 1, 10, 8)
-        mds.Tables("KYAKU").Rows.Add(1, 1234567, K, 4, 2)
-        mds.Tables("KYAKU").Rows.Add(1, 2345678, K, 6, 0)
-        mds.Tables("KYAKU").Rows.Add(1, C, K, 16, 16)
+        mds.Tables("KYAKU").Rows.Add(1, AllDistricts, 1, 10, 8)
+        mds.Tables("KYAKU").Rows.Add(1, 1234567, AllCustomers, 4, 2)
+        mds.Tables("KYAKU").Rows.Add(1, 2345678, AllCustomers, 6, 0)
+        mds.Tables("KYAKU").Rows.Add(1, AllDistricts, AllCustomers, 16, 16)
         mds.Tables("TENPOTOTAL").Rows.Add(1, 50, 5000, 1000)
     End Sub
 
@@ -54,7 +54,7 @@ Public Class ReportTests
 
     Private Sub AddAllStores()
         Main(99999, 1234567, 1, 25, 1000, 250, 20, 800, 0)
-        mds.Tables("KYAKU").Rows.Add(99999, C, K, 20, 10)
+        mds.Tables("KYAKU").Rows.Add(99999, AllDistricts, AllCustomers, 20, 10)
         mds.Tables("TENPOTOTAL").Rows.Add(99999, 100, 10000, 2000)
     End Sub
 
